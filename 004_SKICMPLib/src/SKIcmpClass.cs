@@ -14,6 +14,52 @@ namespace SKICMPLib
     public class SKIcmpClass : _DSKIcmp, SKIcmp, _DSKIcmpEvents_Event
     {
         /// <summary>
+        /// The option properties and the events are extern too: the runtime forwards them to the COM
+        /// object by DispId and through _DSKIcmpEvents_Event's provider.
+        /// </summary>
+        [DispId(1)]
+        public virtual extern short optCheckIfExists { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(1)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(1)] set; }
+        [DispId(2)]
+        public virtual extern short optResolve { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(2)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(2)] set; }
+        [DispId(3)]
+        public virtual extern short optTimeout { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(3)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(3)] set; }
+        [DispId(4)]
+        public virtual extern short optTimestamp { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(4)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(4)] set; }
+        [DispId(5)]
+        public virtual extern short optTTL { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(5)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(5)] set; }
+        [DispId(6)]
+        public virtual extern short optTOS { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(6)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(6)] set; }
+        [DispId(7)]
+        public virtual extern short optCount { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(7)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(7)] set; }
+        [DispId(8)]
+        public virtual extern short optSize { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(8)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(8)] set; }
+        [DispId(9)]
+        public virtual extern short optDoNotFragment { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(9)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(9)] set; }
+        [DispId(10)]
+        public virtual extern short optRecordRoute { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(10)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(10)] set; }
+        [DispId(11)]
+        public virtual extern short optTraceRoute { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(11)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(11)] set; }
+        [DispId(12)]
+        public virtual extern short optNotify { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(12)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(12)] set; }
+        [DispId(22)]
+        public virtual extern short optTraceRouteMaxHopsNumber { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(22)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(22)] set; }
+        [DispId(26)]
+        public virtual extern int optInterval { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(26)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(26)] set; }
+        [DispId(29)]
+        public virtual extern short optAutoSave { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(29)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(29)] set; }
+        [DispId(32)]
+        public virtual extern short optTraceroutePacketCount { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(32)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(32)] set; }
+        [DispId(33)]
+        public virtual extern short optUseIpProtocolVersion { [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(33)] get; [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(33)] set; }
+        public virtual extern event _DSKIcmpEvents_IcmpReplyReceivedEventHandler IcmpReplyReceived;
+        public virtual extern event _DSKIcmpEvents_IcmpCompletedEventHandler IcmpCompleted;
+        public virtual extern event _DSKIcmpEvents_PingReplyReceivedEventHandler PingReplyReceived;
+        public virtual extern event _DSKIcmpEvents_TracerouteReplyReceivedEventHandler TracerouteReplyReceived;
+        public virtual extern event _DSKIcmpEvents_PingCompletedEventHandler PingCompleted;
+        public virtual extern event _DSKIcmpEvents_TracerouteCompletedEventHandler TracerouteCompleted;
+        public virtual extern event _DSKIcmpEvents_PingReplyReceived2EventHandler PingReplyReceived2;
+        public virtual extern event _DSKIcmpEvents_TracerouteReplyReceived2EventHandler TracerouteReplyReceived2;
+        /// <summary>
         /// Each extern method forwards to the COM object by its DispId, so every DispId must match
         /// the component's dispatch interface. Renaming a method here changes nothing, but changing
         /// a DispId calls a different member.
