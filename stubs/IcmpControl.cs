@@ -412,7 +412,10 @@ namespace Stubs
 			{
 				try
 				{
-					reply.Name = Dns.GetHostEntry(reply.Address).HostName;
+					string name = Dns.GetHostEntry(reply.Address).HostName;
+					// Where no name is found, Mono gives the address back, at times with a stray scope id.
+					IPAddress unnamed;
+					reply.Name = IPAddress.TryParse(name, out unnamed) ? reply.Address : name;
 				}
 				catch (SocketException)
 				{
