@@ -208,36 +208,22 @@ namespace Stubs
 
 		public int PingGetReply(ref object pvarRemoteAddress, ref object pvarStatus, ref object pvarReplyingAddress, ref object pvarResolvedReplyingAddress, ref object pvarDataSize, ref object pvarRoundTripTime, ref object pvarTTL, ref object pvarCountHopsInfo)
 		{
-			Reply reply = Take(pingReplies);
+			Reply reply = Take(pingReplies, ref pvarRemoteAddress, ref pvarStatus, ref pvarReplyingAddress, ref pvarResolvedReplyingAddress, ref pvarDataSize, ref pvarRoundTripTime, ref pvarTTL);
 			if (reply == null)
 			{
 				return 1;
 			}
-			pvarRemoteAddress = reply.Destination;
-			pvarStatus = reply.Status;
-			pvarReplyingAddress = reply.Address;
-			pvarResolvedReplyingAddress = reply.Name;
-			pvarDataSize = reply.DataSize;
-			pvarRoundTripTime = reply.RoundTripTime;
-			pvarTTL = reply.Ttl;
 			pvarCountHopsInfo = reply.CountHops;
 			return 0;
 		}
 
 		public int TracerouteGetReply(ref object pvarRemoteAddress, ref object pvarStatus, ref object pvarReplyingAddress, ref object pvarResolvedReplyingAddress, ref object pvarDataSize, ref object pvarRoundTripTime, ref object pvarTTL, ref object pvarHop, ref object pvarPacket)
 		{
-			Reply reply = Take(traceReplies);
+			Reply reply = Take(traceReplies, ref pvarRemoteAddress, ref pvarStatus, ref pvarReplyingAddress, ref pvarResolvedReplyingAddress, ref pvarDataSize, ref pvarRoundTripTime, ref pvarTTL);
 			if (reply == null)
 			{
 				return 1;
 			}
-			pvarRemoteAddress = reply.Destination;
-			pvarStatus = reply.Status;
-			pvarReplyingAddress = reply.Address;
-			pvarResolvedReplyingAddress = reply.Name;
-			pvarDataSize = reply.DataSize;
-			pvarRoundTripTime = reply.RoundTripTime;
-			pvarTTL = reply.Ttl;
 			pvarHop = reply.Hop;
 			pvarPacket = reply.Packet;
 			return 0;
@@ -460,12 +446,29 @@ namespace Stubs
 			}
 		}
 
-		private static Reply Take(Queue<Reply> kept)
+		/// <summary>
+		/// Hands out the oldest kept reply and the values that pings and traces share, or null and
+		/// leaves them as they were when none is kept.
+		/// </summary>
+		private static Reply Take(Queue<Reply> kept, ref object remoteAddress, ref object status, ref object replyingAddress, ref object resolvedReplyingAddress, ref object dataSize, ref object roundTripTime, ref object ttl)
 		{
+			Reply reply;
 			lock (kept)
 			{
-				return kept.Count == 0 ? null : kept.Dequeue();
+				if (kept.Count == 0)
+				{
+					return null;
+				}
+				reply = kept.Dequeue();
 			}
+			remoteAddress = reply.Destination;
+			status = reply.Status;
+			replyingAddress = reply.Address;
+			resolvedReplyingAddress = reply.Name;
+			dataSize = reply.DataSize;
+			roundTripTime = reply.RoundTripTime;
+			ttl = reply.Ttl;
+			return reply;
 		}
 
 		private void Stop(Func<Run, bool> which)

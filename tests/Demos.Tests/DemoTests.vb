@@ -33,6 +33,21 @@ Public Class DemoTests
         Return Rows(form)
     End Function
 
+    ''' <summary>
+    ''' Clicks Start, then Stop once the rows come, and checks that no row comes after the run
+    ''' has ended. Returns how many rows there are.
+    ''' </summary>
+    Private Shared Function StartThenStop(form As Form, rowsBeforeStop As Integer, quietSeconds As Double) As Integer
+        Find(Of Button)(form, "buttonStart").PerformClick()
+        Assert.True(PumpUntil(Function() Rows(form).Length >= rowsBeforeStop, 10))
+        Find(Of Button)(form, "buttonStop").PerformClick()
+        PumpUntil(Function() False, 0.5)
+        Dim stopped As Integer = Rows(form).Length
+        PumpUntil(Function() False, quietSeconds)
+        Assert.Equal(stopped, Rows(form).Length)
+        Return stopped
+    End Function
+
     <Fact>
     Public Sub TraceTo127001ListsHop1SuccessWithDataSizeClampedTo1400()
         Using form As New TraceRouteDemo.Form1()
@@ -58,14 +73,7 @@ Public Class DemoTests
             Find(Of TextBox)(form, "HostEdit").Text = "127.0.0.1"
             ' So many packets at hop 1 that the trace runs until it is stopped.
             Find(Of AxSKICMPLib.AxSKIcmp)(form, "AxSKIcmp").optTraceroutePacketCount = 30000
-            Find(Of Button)(form, "buttonStart").PerformClick()
-            Assert.True(PumpUntil(Function() Rows(form).Length > 0, 10))
-            Find(Of Button)(form, "buttonStop").PerformClick()
-            PumpUntil(Function() False, 0.5)
-            Dim stopped As Integer = Rows(form).Length
-            PumpUntil(Function() False, 1)
-            Assert.Equal(stopped, Rows(form).Length)
-            Assert.True(stopped < 30000)
+            Assert.True(StartThenStop(form, 1, 1) < 30000)
         End Using
     End Sub
 
@@ -89,14 +97,8 @@ Public Class DemoTests
             form.Show()
             Find(Of TextBox)(form, "HostEdit").Text = "localhost"
             Find(Of CheckBox)(form, "CheckPingUntilStopped").Checked = True
-            Find(Of Button)(form, "buttonStart").PerformClick()
-            Assert.True(PumpUntil(Function() Rows(form).Length >= 2, 10))
-            Find(Of Button)(form, "buttonStop").PerformClick()
-            PumpUntil(Function() False, 0.5)
-            Dim stopped As Integer = Rows(form).Length
-            ' One more request would have come a second after the last.
-            PumpUntil(Function() False, 1.5)
-            Assert.Equal(stopped, Rows(form).Length)
+            ' One more request would come a second after the last.
+            StartThenStop(form, 2, 1.5)
         End Using
     End Sub
 
