@@ -19,10 +19,10 @@ Public Class Form1
 
     Private Sub buttonStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonStart.Click
         ResultsLst.Items.Clear()
-        Dim nHops As Integer
-        Dim nDataSize As Integer
-        ' Hops are clamped to 1..30. For example, 45 becomes 30 and 0 becomes 1.
-        nHops = CInt(HopsEdit.Text)
+        Dim nHops As Decimal
+        Dim nDataSize As Decimal
+        ' Hops are clamped to 1..30. For example, 45 becomes 30, and 0 or text that is no number becomes 1.
+        Decimal.TryParse(HopsEdit.Text, nHops)
         If nHops < 1 Then
             nHops = 1
         Else
@@ -31,7 +31,7 @@ Public Class Form1
             End If
         End If
         ' Data size is clamped to 64..1400, which also keeps it in range for CShort.
-        nDataSize = CInt(DataSizeEdit.Text)
+        Decimal.TryParse(DataSizeEdit.Text, nDataSize)
         If nDataSize < 64 Then
             nDataSize = 64
         Else

@@ -49,10 +49,11 @@ Public Class DemoTests
     End Function
 
     <Fact>
-    Public Sub TraceTo127001ListsHop1SuccessWithDataSizeClampedTo1400()
+    Public Sub TraceTo127001ListsHop1SuccessWithHopsAndDataSizeClamped()
         Using form As New TraceRouteDemo.Form1()
             form.Show()
             Find(Of TextBox)(form, "HostEdit").Text = "127.0.0.1"
+            Find(Of TextBox)(form, "HopsEdit").Text = "99999999999"
             Find(Of TextBox)(form, "DataSizeEdit").Text = "2000"
             Dim result As String()() = Start(form)
             Assert.NotEmpty(result)
@@ -63,6 +64,9 @@ Public Class DemoTests
                 Assert.Equal("127.0.0.1", row(4))
                 Assert.Equal("1400", row(6))
             Next
+            Assert.Equal(30S, Find(Of AxSKICMPLib.AxSKIcmp)(form, "AxSKIcmp").optTraceRouteMaxHopsNumber)
+            Find(Of TextBox)(form, "DataSizeEdit").Text = ""
+            Assert.Equal("64", Start(form).First()(6))
         End Using
     End Sub
 
