@@ -5,13 +5,13 @@ Public Class Form1
         ResultsLst.Items.Clear()
 
 
-        Dim nPackets As Integer
+        Dim nPackets As Decimal
         ' A count of 0 is sent when pinging until stopped.
         If CheckPingUntilStopped.CheckState Then
             nPackets = 0
         Else
-            ' Clamped to 1..100; for example 250 becomes 100.
-            nPackets = CountPacketsEdit.Text
+            ' Clamped to 1..100; for example 250 becomes 100, and text that is no number becomes 1.
+            Decimal.TryParse(CountPacketsEdit.Text, nPackets)
             If nPackets < 1 Then
                 nPackets = 1
             ElseIf nPackets > 100 Then
@@ -19,9 +19,9 @@ Public Class Form1
             End If
         End If
 
-        Dim nDataSize As Integer
-        nDataSize = DataSizeEdit.Text
-        ' Clamped to 64..1400; for example 20 becomes 64.
+        Dim nDataSize As Decimal
+        Decimal.TryParse(DataSizeEdit.Text, nDataSize)
+        ' Clamped to 64..1400; for example 20 or text that is no number becomes 64.
         If nDataSize < 64 Then
             nDataSize = 64
         ElseIf nDataSize > 1400 Then

@@ -87,11 +87,15 @@ Public Class DemoTests
             form.Show()
             Find(Of TextBox)(form, "HostEdit").Text = "localhost"
             Find(Of TextBox)(form, "CountPacketsEdit").Text = "2"
+            Find(Of TextBox)(form, "DataSizeEdit").Text = "abc"
             Dim result As String()() = Start(form)
             ' Address, status, replying address, resolved name, data size, time, TTL, count/hops
             Assert.Equal(2, result.Length)
             Assert.All(result, Sub(row) Assert.Equal({"localhost", "0 (Success)", "127.0.0.1"}, row.Take(3)))
+            Assert.All(result, Sub(row) Assert.Equal("64", row(4)))
             Assert.Equal({"1/", "2/"}, result.Select(Function(row) row(7).Substring(0, 2)))
+            Find(Of TextBox)(form, "CountPacketsEdit").Text = ""
+            Assert.Single(Start(form))
         End Using
     End Sub
 
