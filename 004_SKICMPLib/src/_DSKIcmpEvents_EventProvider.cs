@@ -416,11 +416,22 @@ namespace SKICMPLib
             this.m_ConnectionPointContainer = (IConnectionPointContainer)container;
         }
         /// <summary>
-        /// This only suppresses finalization. Sinks remain advised and the connection point stays
-        /// held until each handler is removed through its event.
+        /// Unadvises every sink still advised and releases the connection point, as the removal
+        /// of the last handler does.
         /// </summary>
         public void Dispose()
         {
+            lock (this)
+            {
+                if (this.m_ConnectionPoint != null)
+                {
+                    foreach (_DSKIcmpEvents_SinkHelper oSink in this.m_aEventSinkHelpers)
+                        this.m_ConnectionPoint.Unadvise(oSink.m_dwCookie);
+                    Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }

@@ -204,5 +204,13 @@ public class AxSKIcmpTests : IDisposable
 		control.ICMPSendEchoRequest("localhost");
 		Assert.True(completed.WaitOne(10000));
 		Assert.Equal(new[] { "localhost 0 127.0.0.1" }, events);
+
+		// Dispose unadvises the sinks; only then does ReleaseComObject refuse the managed control.
+		Assert.Throws<ArgumentException>(((IDisposable)source).Dispose);
+		completed.Reset();
+		((_DSKIcmpEvents_Event)Activator.CreateInstance(provider, control)).PingCompleted += () => completed.Set();
+		control.ICMPSendEchoRequest("localhost");
+		Assert.True(completed.WaitOne(10000));
+		Assert.Single(events);
 	}
 }
