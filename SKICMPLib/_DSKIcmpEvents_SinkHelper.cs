@@ -10,7 +10,6 @@ namespace SKICMPLib
     [ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FHidden)]
     public sealed class _DSKIcmpEvents_SinkHelper : _DSKIcmpEvents
     {
-        // Fields
         public _DSKIcmpEvents_IcmpReplyReceivedEventHandler m_IcmpReplyReceivedDelegate;
         public _DSKIcmpEvents_IcmpCompletedEventHandler m_IcmpCompletedDelegate;
         public _DSKIcmpEvents_PingReplyReceivedEventHandler m_PingReplyReceivedDelegate;
@@ -25,7 +24,6 @@ namespace SKICMPLib
         /// </summary>
         public int m_dwCookie;
 
-        // Methods
         public void IcmpCompleted()
         {
             // Reads the field once into a local so that clearing it on another thread between the
@@ -35,17 +33,15 @@ namespace SKICMPLib
             if (handler != null)
             {
                 handler();
-                return;
             }
         }
 
-        public void IcmpReplyReceived(string Param1, string Param2, short Param3)
+        public void IcmpReplyReceived(string strRemoteAddress, string strMessage, short nStatus)
         {
             _DSKIcmpEvents_IcmpReplyReceivedEventHandler handler = this.m_IcmpReplyReceivedDelegate;
             if (handler != null)
             {
-                handler(Param1, Param2, Param3);
-                return;
+                handler(strRemoteAddress, strMessage, nStatus);
             }
         }
 
@@ -55,7 +51,6 @@ namespace SKICMPLib
             if (handler != null)
             {
                 handler();
-                return;
             }
         }
 
@@ -63,13 +58,12 @@ namespace SKICMPLib
         /// Arguments pass through unchanged and in the same order, so the delegate signature must
         /// match this one exactly.
         /// </summary>
-        public void PingReplyReceived(string Param1, int Param2, string Param3, string Param4, short Param5, int Param6, short Param7, string Param8)
+        public void PingReplyReceived(string strRemoteAddress, int lStatus, string strReplyingAddress, string strResolvedReplyingAddress, short nDataSize, int lRoundTripTime, short nTTL, string strCountHopsInfo)
         {
             _DSKIcmpEvents_PingReplyReceivedEventHandler handler = this.m_PingReplyReceivedDelegate;
             if (handler != null)
             {
-                handler(Param1, Param2, Param3, Param4, Param5, Param6, Param7, Param8);
-                return;
+                handler(strRemoteAddress, lStatus, strReplyingAddress, strResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, strCountHopsInfo);
             }
         }
 
@@ -77,13 +71,12 @@ namespace SKICMPLib
         /// The "2" events carry the same positions as the originals, but the strings arrive as
         /// VARIANTs (object) and are not converted here.
         /// </summary>
-        public void PingReplyReceived2(object Param1, int Param2, object Param3, object Param4, short Param5, int Param6, short Param7, object Param8)
+        public void PingReplyReceived2(object varRemoteAddress, int lStatus, object varReplyingAddress, object varResolvedReplyingAddress, short nDataSize, int lRoundTripTime, short nTTL, object varCountHopsInfo)
         {
             _DSKIcmpEvents_PingReplyReceived2EventHandler handler = this.m_PingReplyReceived2Delegate;
             if (handler != null)
             {
-                handler(Param1, Param2, Param3, Param4, Param5, Param6, Param7, Param8);
-                return;
+                handler(varRemoteAddress, lStatus, varReplyingAddress, varResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, varCountHopsInfo);
             }
         }
 
@@ -93,27 +86,24 @@ namespace SKICMPLib
             if (handler != null)
             {
                 handler();
-                return;
             }
         }
 
-        public void TracerouteReplyReceived(string Param1, int Param2, string Param3, string Param4, short Param5, int Param6, short Param7, short Param8, short Param9)
+        public void TracerouteReplyReceived(string strRemoteAddress, int lStatus, string strReplyingAddress, string strResolvedReplyingAddress, short nDataSize, int lRoundTripTime, short nTTL, short nHop, short nPacket)
         {
             _DSKIcmpEvents_TracerouteReplyReceivedEventHandler handler = this.m_TracerouteReplyReceivedDelegate;
             if (handler != null)
             {
-                handler(Param1, Param2, Param3, Param4, Param5, Param6, Param7, Param8, Param9);
-                return;
+                handler(strRemoteAddress, lStatus, strReplyingAddress, strResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, nHop, nPacket);
             }
         }
 
-        public void TracerouteReplyReceived2(object Param1, int Param2, object Param3, object Param4, short Param5, int Param6, short Param7, short Param8, short Param9)
+        public void TracerouteReplyReceived2(object varRemoteAddress, int lStatus, object varReplyingAddress, object varResolvedReplyingAddress, short nDataSize, int lRoundTripTime, short nTTL, short nHop, short nPacket)
         {
             _DSKIcmpEvents_TracerouteReplyReceived2EventHandler handler = this.m_TracerouteReplyReceived2Delegate;
             if (handler != null)
             {
-                handler(Param1, Param2, Param3, Param4, Param5, Param6, Param7, Param8, Param9);
-                return;
+                handler(varRemoteAddress, lStatus, varReplyingAddress, varResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, nHop, nPacket);
             }
         }
 
