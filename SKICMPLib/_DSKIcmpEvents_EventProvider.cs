@@ -27,11 +27,11 @@ namespace SKICMPLib
         private void Init()
         {
             IConnectionPoint pCP = null;
-            // The GUID names the outgoing event interface whose connection point the container is
-            // asked for. It must match the interface the component fires.
-            Guid tmp = new Guid(new byte[] { 0x84, 0x21, 0x2F, 0x34, 0x25, 0x5A, 0xD7, 0x4D, 0x88, 0x4D, 0x5C, 0x9A, 0x1E, 0xDE, 0x2C, 0x1B });
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pCP);
-            this.m_ConnectionPoint = (IConnectionPoint)pCP;
+            // The container is asked for the connection point of the outgoing event interface
+            // that the component fires.
+            Guid eventsInterfaceId = typeof(_DSKIcmpEvents).GUID;
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref eventsInterfaceId, out pCP);
+            this.m_ConnectionPoint = pCP;
             // This recreates the sink list because the last removal sets it to null. It must be
             // non-null whenever m_ConnectionPoint is set.
             this.m_aEventSinkHelpers = new ArrayList();
