@@ -88,9 +88,7 @@ Public Class Form1
                 Dim i As Integer
                 For i = 0 To o_responseArrayCnt
                     Dim oResponse As Response = m_ResponseArray.m_responseArray(i)
-                    Dim oListViewItem As New ListViewItem
-                    Dim nItemCnt As Long
-                    nItemCnt = ResultsLst.Items.Count
+                    Dim oListViewItem As ListViewItem
 
                     Dim strStatus As String
                     strStatus = ""
@@ -133,9 +131,9 @@ Public Class Form1
     ''' Sets strStatus to the text for a reply status code; any code not listed gives "Unknown
     ''' Error".
     ''' </summary>
-    Private Sub Check_status(ByRef Status_x As Integer, ByRef strStatus As String)
+    Private Sub Check_status(ByRef lStatus As Integer, ByRef strStatus As String)
 
-        Select Case Status_x
+        Select Case lStatus
             Case 0
                 strStatus = "Success"
             Case 11001

@@ -109,15 +109,14 @@ Public Class Form1
                 ' The upper bound is count - 1 because a For loop includes its end value.
                 For i As Integer = 0 To count
                     Dim response As Response = CType(m_ResponseArray.m_responseArray.Item(i), Response)
-                    Dim item As New ListViewItem
-                    Dim nStartIndex As Long = ResultsLst.Items.Count
+                    Dim item As ListViewItem
                     Dim strStatus As String = ""
 
                     Check_status(response.lStatus, strStatus)
                     item = ResultsLst.Items.Add(CStr(response.nHop))
                     item.SubItems.Add(CStr(response.nPacket))
                     item.SubItems.Add(response.strRemoteAddress)
-                    item.SubItems.Add(CStr(response.lStatus & " (" & strStatus & ")"))
+                    item.SubItems.Add(response.lStatus & " (" & strStatus & ")")
                     item.SubItems.Add(response.strReplyingAddress)
                     item.SubItems.Add(response.strResolvedReplyingAddress)
                     item.SubItems.Add(CStr(response.nDataSize))
@@ -141,8 +140,8 @@ Public Class Form1
     ''' <summary>
     ''' Maps a reply status code to display text. Codes not listed here show as "Unknown Error".
     ''' </summary>
-    Private Sub Check_status(ByRef Status_x As Integer, ByRef strStatus As String)
-        Select Case (Status_x)
+    Private Sub Check_status(ByRef lStatus As Integer, ByRef strStatus As String)
+        Select Case (lStatus)
             Case 0
                 strStatus = "Success"
             Case 11001
