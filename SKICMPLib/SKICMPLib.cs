@@ -6,14 +6,13 @@ namespace SKICMPLib {
     
     /// <summary>
     /// Late-bound dispatch interface of the control. The Guid must match the control's type library
-    /// exactly or the cast from the COM object fails. TypeLibType 4112 sets the dispatchable and
-    /// hidden flags, so tools list this interface under the control's coclass rather than on its
-    /// own.
+    /// exactly or the cast from the COM object fails. TypeLibType sets the dispatchable and hidden
+    /// flags, so tools list this interface under the control's coclass rather than on its own.
     /// </summary>
     [System.Runtime.InteropServices.ComImportAttribute()]
     [System.Runtime.InteropServices.GuidAttribute("6B8EFCBD-4054-4CE4-ABFB-0C1F6E3CE6B0")]
     [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4112)))]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable | System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     public interface _DSKIcmp {
         /// <summary>
         /// The option properties. Each is read and written through IDispatch by its DispId, like the
@@ -274,7 +273,7 @@ namespace SKICMPLib {
     [System.Runtime.InteropServices.ComImportAttribute()]
     [System.Runtime.InteropServices.GuidAttribute("342F2184-5A25-4DD7-884D-5C9A1EDE2C1B")]
     [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(4096)))]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FDispatchable)]
     public interface _DSKIcmpEvents {
         
         /// <summary>
@@ -333,7 +332,7 @@ namespace SKICMPLib {
     /// creates to turn each add and remove into an Advise or Unadvise on the control.
     /// </summary>
     [System.Runtime.InteropServices.ComEventInterfaceAttribute(typeof(_DSKIcmpEvents), typeof(_DSKIcmpEvents_EventProvider))]
-    [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(16)))]
+    [System.Runtime.InteropServices.TypeLibTypeAttribute(System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
     [System.Runtime.InteropServices.ComVisible(false)]
     public interface _DSKIcmpEvents_Event {
         
