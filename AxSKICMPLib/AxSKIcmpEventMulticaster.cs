@@ -25,36 +25,30 @@ namespace AxSKICMPLib {
         /// host.
         /// </summary>
         public virtual void IcmpReplyReceived(string strRemoteAddress, string strMessage, short nStatus) {
-            _DSKIcmpEvents_IcmpReplyReceivedEvent e = new _DSKIcmpEvents_IcmpReplyReceivedEvent(strRemoteAddress, strMessage, nStatus);
-            this.parent.RaiseOnIcmpReplyReceived(parent, e);
+            this.parent.RaiseOnIcmpReplyReceived(parent, new _DSKIcmpEvents_IcmpReplyReceivedEvent(strRemoteAddress, strMessage, nStatus));
         }
         
         /// <summary>
         /// Completion notifications carry no data, so a fresh empty EventArgs is sent each time.
         /// </summary>
         public virtual void IcmpCompleted() {
-            System.EventArgs e = new System.EventArgs();
-            this.parent.RaiseOnIcmpCompleted(parent, e);
+            this.parent.RaiseOnIcmpCompleted(parent, new System.EventArgs());
         }
         
         public virtual void PingReplyReceived(string strRemoteAddress, int lStatus, string strReplyingAddress, string strResolvedReplyingAddress, short nDataSize, int lRoundTripTime, short nTTL, string strCountHopsInfo) {
-            _DSKIcmpEvents_PingReplyReceivedEvent e = new _DSKIcmpEvents_PingReplyReceivedEvent(strRemoteAddress, lStatus, strReplyingAddress, strResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, strCountHopsInfo);
-            this.parent.RaiseOnPingReplyReceived(parent, e);
+            this.parent.RaiseOnPingReplyReceived(parent, new _DSKIcmpEvents_PingReplyReceivedEvent(strRemoteAddress, lStatus, strReplyingAddress, strResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, strCountHopsInfo));
         }
         
         public virtual void TracerouteReplyReceived(string strRemoteAddress, int lStatus, string strReplyingAddress, string strResolvedReplyingAddress, short nDataSize, int lRoundTripTime, short nTTL, short nHop, short nPacket) {
-            _DSKIcmpEvents_TracerouteReplyReceivedEvent e = new _DSKIcmpEvents_TracerouteReplyReceivedEvent(strRemoteAddress, lStatus, strReplyingAddress, strResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, nHop, nPacket);
-            this.parent.RaiseOnTracerouteReplyReceived(parent, e);
+            this.parent.RaiseOnTracerouteReplyReceived(parent, new _DSKIcmpEvents_TracerouteReplyReceivedEvent(strRemoteAddress, lStatus, strReplyingAddress, strResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, nHop, nPacket));
         }
         
         public virtual void PingCompleted() {
-            System.EventArgs e = new System.EventArgs();
-            this.parent.RaiseOnPingCompleted(parent, e);
+            this.parent.RaiseOnPingCompleted(parent, new System.EventArgs());
         }
         
         public virtual void TracerouteCompleted() {
-            System.EventArgs e = new System.EventArgs();
-            this.parent.RaiseOnTracerouteCompleted(parent, e);
+            this.parent.RaiseOnTracerouteCompleted(parent, new System.EventArgs());
         }
         
         /// <summary>
@@ -62,13 +56,11 @@ namespace AxSKICMPLib {
         /// to cast them.
         /// </summary>
         public virtual void PingReplyReceived2(object varRemoteAddress, int lStatus, object varReplyingAddress, object varResolvedReplyingAddress, short nDataSize, int lRoundTripTime, short nTTL, object varCountHopsInfo) {
-            _DSKIcmpEvents_PingReplyReceived2Event e = new _DSKIcmpEvents_PingReplyReceived2Event(varRemoteAddress, lStatus, varReplyingAddress, varResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, varCountHopsInfo);
-            this.parent.RaiseOnPingReplyReceived2(parent, e);
+            this.parent.RaiseOnPingReplyReceived2(parent, new _DSKIcmpEvents_PingReplyReceived2Event(varRemoteAddress, lStatus, varReplyingAddress, varResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, varCountHopsInfo));
         }
         
         public virtual void TracerouteReplyReceived2(object varRemoteAddress, int lStatus, object varReplyingAddress, object varResolvedReplyingAddress, short nDataSize, int lRoundTripTime, short nTTL, short nHop, short nPacket) {
-            _DSKIcmpEvents_TracerouteReplyReceived2Event e = new _DSKIcmpEvents_TracerouteReplyReceived2Event(varRemoteAddress, lStatus, varReplyingAddress, varResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, nHop, nPacket);
-            this.parent.RaiseOnTracerouteReplyReceived2(parent, e);
+            this.parent.RaiseOnTracerouteReplyReceived2(parent, new _DSKIcmpEvents_TracerouteReplyReceived2Event(varRemoteAddress, lStatus, varReplyingAddress, varResolvedReplyingAddress, nDataSize, lRoundTripTime, nTTL, nHop, nPacket));
         }
     }
 }
