@@ -116,7 +116,7 @@ namespace Stubs
 			}
 			if (type == (v6 ? 1 : 3))
 			{
-				return v6 ? new[] { 11002, 11004, 11003, 11003, 11005 }[Math.Min(code, 3)] : code <= 3 ? 11002 + code : 11003;
+				return v6 ? new[] { 11002, 11004, 11003, 11003 }[Math.Min(code, 3)] : code <= 3 ? 11002 + code : 11003;
 			}
 			if (type == (v6 ? 4 : 12))
 			{
